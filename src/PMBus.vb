@@ -247,13 +247,17 @@ Public Class PMBus
                     ' here.
                     Return Me.writeBlock(devAddr, c.code, dataValue.Length, dataValue, False)
 
-                'send a block to a device to sent up commmand
-                'readback a block to retrieve the data (Coefficients Command)
                 Case WriteTrans.invalid
                     ' Returns ERR without any bus traffic.
                     Return Status.ERR
 
+                'send a block to a device to sent up commmand
+                'readback a block to retrieve the data (Coefficients Command)
                 Case WriteTrans.blockReadblockWriteProcessCall
+                    ' The reply lands in a local buffer and is not handed back.
+                    Dim data_ret_u8(33 - 1) As Byte
+                    Dim byte_count_ret_u8 As Integer
+                    Return Me.blockWriteBlockReadProcessCall(devAddr, c.code, dataValue.Length, dataValue, byte_count_ret_u8, data_ret_u8)
             End Select
         Catch ex As Exception
             ' This works the same as in pmbusRead: the exception text goes to a modal message

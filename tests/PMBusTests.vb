@@ -74,6 +74,12 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub CoefficientsAreWrittenByTheProcessCall()
+        bus.pmbusWrite(devAddr, Command.coefficients, {1, 2}, PMBus.WriteTrans.blockWrite)
+        Assert.Equal({"40 blockWriteBlockReadProcessCall 30 [88 01 / 02 01 02] OK"}, onBus(Sub() Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, Command.coefficients, {&H88, 1}))))
+    End Sub
+
+    <Fact>
     Public Sub TheCallersTransactionOverridesTheTable()
         Dim data() As Byte = Nothing
         Assert.Equal({"40 writeWord 8B [34 12] OK", "40 readByte 8B [34] OK"}, onBus(Sub()
