@@ -1080,11 +1080,11 @@ Public Class PMBus
         commands(Command.mfr_tambient_min).writeTrans = WriteTrans.invalid 'Read Only
         commands(Command.mfr_tambient_min).readTrans = ReadTrans.readWord
 
-        ' Fills user_data_00 to user_data_15, codes &HB0 to &HBF, as block writes and block
+        ' Fills user_data_00 to user_data_17, codes &HB0 to &HC1, as block writes and block
         ' reads.
-        For i As Integer = 0 To 15
+        For i As Integer = 0 To 17
             ' CByte would throw OverflowException above 255, but the largest value reached
-            ' here is &HBF. For example, i = 7 gives code &HB7.
+            ' here is &HC1. For example, i = 7 gives code &HB7.
             commands(Command.user_data_00 + i).code = CByte(Command.user_data_00 + i)
             ' Format pads to two digits, so i = 7 gives "USER_DATA_07".
             commands(Command.user_data_00 + i).name = "USER_DATA_" & Format(i, "00")

@@ -33,6 +33,15 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
+    Public Sub UserData16And17GoOnTheBusUnderTheirOwnCodes()
+        Assert.Equal({"USER_DATA_16", "USER_DATA_17"}, {bus.commands(Command.user_data_16).name, bus.commands(Command.user_data_17).name})
+        Assert.Equal({"40 writeBlock C1 [07] OK", "40 readBlock C1 [01 07] OK"}, onBus(Sub()
+                                                                                      bus.pmbusWrite(devAddr, Command.user_data_17, {7})
+                                                                                      bus.pmbusRead(devAddr, Command.user_data_17, {})
+                                                                                  End Sub))
+    End Sub
+
+    <Fact>
     Public Sub AByteIsWrittenAndReadBack()
         Dim data() As Byte = Nothing
         Assert.Equal({"40 writeByte 01 [80] OK", "40 readByte 01 [80] OK"}, onBus(Sub()
