@@ -42,31 +42,21 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
-    Public Sub AByteIsWrittenAndReadBack()
-        Dim data() As Byte = Nothing
-        Assert.Equal({"40 writeByte 01 [80] OK", "40 readByte 01 [80] OK"}, onBus(Sub()
-                                                                                     Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, Command.operation, {&H80, &H1}))
-                                                                                     Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.operation, data))
-                                                                                 End Sub))
-        Assert.Equal({&H80}, data)
-    End Sub
-
-    <Fact>
-    Public Sub AWordIsWrittenAndReadBack()
-        Dim data() As Byte = Nothing
-        Assert.Equal({"40 writeWord 21 [34 12] OK", "40 readWord 21 [34 12] OK"}, onBus(Sub()
-                                                                                        Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, Command.vout_command, {&H12, &H34}))
-                                                                                        Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.vout_command, data))
-                                                                                    End Sub))
-        Assert.Equal({&H34, &H12}, data)
-    End Sub
-
-    <Fact>
-    Public Sub ABlockIsWrittenAndReadBackBehindItsCount()
-        Dim data() As Byte = {}
-        Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, Command.mfr_id, {&H50, &H53, &H55}))
-        Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.mfr_id, data))
-        Assert.Equal({3, &H50, &H53, &H55}, data)
+    Public Sub AByteAWordAndABlockAreWrittenAndReadBackByTheTablesTransactions()
+        Dim byteData(), wordData(), blockData() As Byte
+        Assert.Equal({"40 writeByte 01 [12] OK", "40 writeWord 21 [34 12] OK", "40 writeBlock 99 [12 34] OK",
+                      "40 readByte 01 [12] OK", "40 readWord 21 [34 12] OK", "40 readBlock 99 [02 12 34] OK"},
+                     onBus(Sub()
+                               For Each id As Command In {Command.operation, Command.vout_command, Command.mfr_id}
+                                   Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, id, {&H12, &H34}))
+                               Next
+                               Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.operation, byteData))
+                               Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.vout_command, wordData))
+                               Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.mfr_id, blockData))
+                           End Sub))
+        Assert.Equal({&H12}, byteData)
+        Assert.Equal({&H34, &H12}, wordData)
+        Assert.Equal({2, &H12, &H34}, blockData)
     End Sub
 
     <Fact>
