@@ -517,16 +517,16 @@ Public Class PMBus
         commands(Command.store_default_all).writeTrans = WriteTrans.sendByte 'Write Only
         commands(Command.store_default_all).readTrans = ReadTrans.invalid
 
-        ' Unlike the store_ entries, the restore_ entries are mapped to writeByte, so
-        ' pmbusWrite sends dataValue(0) after the code for them.
+        ' The _all entries are mapped to sendByte. The _code entries are mapped to writeByte,
+        ' so pmbusWrite sends dataValue(0), the code to store or restore, after theirs.
         commands(Command.restore_default_all).code = Command.restore_default_all
         commands(Command.restore_default_all).name = "RESTORE_DEFAULT_ALL"
-        commands(Command.restore_default_all).writeTrans = WriteTrans.writeByte 'Write Only
+        commands(Command.restore_default_all).writeTrans = WriteTrans.sendByte 'Write Only
         commands(Command.restore_default_all).readTrans = ReadTrans.invalid
 
         commands(Command.store_default_code).code = Command.store_default_code
         commands(Command.store_default_code).name = "STORE_DEFAULT_CODE"
-        commands(Command.store_default_code).writeTrans = WriteTrans.sendByte 'Write Only
+        commands(Command.store_default_code).writeTrans = WriteTrans.writeByte 'Write Only
         commands(Command.store_default_code).readTrans = ReadTrans.invalid
 
         commands(Command.restore_default_code).code = Command.restore_default_code
@@ -541,12 +541,12 @@ Public Class PMBus
 
         commands(Command.restore_user_all).code = Command.restore_user_all
         commands(Command.restore_user_all).name = "RESTORE_USER_ALL"
-        commands(Command.restore_user_all).writeTrans = WriteTrans.writeByte 'Write Only
+        commands(Command.restore_user_all).writeTrans = WriteTrans.sendByte 'Write Only
         commands(Command.restore_user_all).readTrans = ReadTrans.invalid
 
         commands(Command.store_user_code).code = Command.store_user_code
         commands(Command.store_user_code).name = "STORE_USER_CODE"
-        commands(Command.store_user_code).writeTrans = WriteTrans.sendByte 'Write Only
+        commands(Command.store_user_code).writeTrans = WriteTrans.writeByte 'Write Only
         commands(Command.store_user_code).readTrans = ReadTrans.invalid
 
         commands(Command.restore_user_code).code = Command.restore_user_code
@@ -729,12 +729,10 @@ Public Class PMBus
         commands(Command.iout_uc_fault_limit).writeTrans = WriteTrans.writeWord 'Write and Read Only
         commands(Command.iout_uc_fault_limit).readTrans = ReadTrans.readWord
 
-        ' Unlike the other response entries, this one is mapped to word transfers, so a read
-        ' returns two bytes and a write needs two.
         commands(Command.iout_uc_fault_response).code = Command.iout_uc_fault_response
         commands(Command.iout_uc_fault_response).name = "IOUT_UC_FAULT_RESPONSE"
-        commands(Command.iout_uc_fault_response).writeTrans = WriteTrans.writeWord 'Write and Read Only
-        commands(Command.iout_uc_fault_response).readTrans = ReadTrans.readWord
+        commands(Command.iout_uc_fault_response).writeTrans = WriteTrans.writeByte 'Write and Read Only
+        commands(Command.iout_uc_fault_response).readTrans = ReadTrans.readByte
 
         commands(Command.pout_fault_limit).code = Command.pout_fault_limit
         commands(Command.pout_fault_limit).name = "POUT_FAULT_LIMIT"

@@ -44,24 +44,32 @@ Public Class PMBusTests
     <Fact>
     Public Sub AByteAWordAndABlockAreWrittenAndReadBackByTheTablesTransactions()
         Dim byteData(), wordData(), blockData() As Byte
-        Assert.Equal({"40 writeByte 01 [12] OK", "40 writeWord 21 [34 12] OK", "40 writeBlock 99 [12 34] OK",
-                      "40 readByte 01 [12] OK", "40 readWord 21 [34 12] OK", "40 readBlock 99 [02 12 34] OK"},
+        Dim responseData() As Byte = Nothing
+        Assert.Equal({"40 writeByte 01 [12] OK", "40 writeWord 21 [34 12] OK", "40 writeBlock 99 [12 34] OK", "40 writeByte 4C [12] OK",
+                      "40 readByte 01 [12] OK", "40 readWord 21 [34 12] OK", "40 readBlock 99 [02 12 34] OK", "40 readByte 4C [12] OK"},
                      onBus(Sub()
-                               For Each id As Command In {Command.operation, Command.vout_command, Command.mfr_id}
+                               For Each id As Command In {Command.operation, Command.vout_command, Command.mfr_id, Command.iout_uc_fault_response}
                                    Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, id, {&H12, &H34}))
                                Next
                                Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.operation, byteData))
                                Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.vout_command, wordData))
                                Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.mfr_id, blockData))
+                               Assert.Equal(Status.OK, bus.pmbusRead(devAddr, Command.iout_uc_fault_response, responseData))
                            End Sub))
         Assert.Equal({&H12}, byteData)
         Assert.Equal({&H34, &H12}, wordData)
         Assert.Equal({2, &H12, &H34}, blockData)
+        Assert.Equal({&H12}, responseData)
     End Sub
 
     <Fact>
-    Public Sub ClearFaultsPutsOnlyItsCodeOnTheBus()
-        Assert.Equal({"40 sendByte 03 [] OK"}, onBus(Sub() Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, Command.clear_faults, {&H55}))))
+    Public Sub SendByteCommandsPutOnlyTheirCodeOnTheBus()
+        Assert.Equal({"40 sendByte 03 [] OK", "40 sendByte 12 [] OK", "40 sendByte 16 [] OK", "40 writeByte 13 [21] OK", "40 writeByte 17 [21] OK"},
+                     onBus(Sub()
+                               For Each id As Command In {Command.clear_faults, Command.restore_default_all, Command.restore_user_all, Command.store_default_code, Command.store_user_code}
+                                   Assert.Equal(Status.OK, bus.pmbusWrite(devAddr, id, {&H21}))
+                               Next
+                           End Sub))
     End Sub
 
     <Fact>
