@@ -171,6 +171,7 @@ Public Class PMBus
                         ' leaves nine elements, indices 0 to 8.
                         ReDim Preserve data_ret2_u8(byte_count_ret2_u8)
                         dataValue = data_ret2_u8
+                        Return ret
                     Else
                         ' On failure the caller's array comes back unchanged, because the
                         ' clear and the replacement happen only after OK.
