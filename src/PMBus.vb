@@ -188,8 +188,9 @@ Public Class PMBus
         Catch ex As Exception
             ' Every exception ends here, including an out-of-range commandID and a Nothing
             ' dataValue. Its text appears in a modal message box that blocks until dismissed,
-            ' nothing is rethrown, and the function returns the default value of Status.
+            ' nothing is rethrown, and the function returns ERR.
             MsgBox(ex.ToString)
+            Return Status.ERR
         End Try
     End Function
 
@@ -262,10 +263,10 @@ Public Class PMBus
             End Select
         Catch ex As Exception
             ' This works the same as in pmbusRead: the exception text goes to a modal message
-            ' box and nothing reaches the caller. The result is the default value of Status,
-            ' so a dataValue that is too short shows up as a returned status rather than as an
-            ' exception.
+            ' box and nothing reaches the caller. The result is ERR, so a dataValue that is too
+            ' short shows up as a returned status rather than as an exception.
             MsgBox(ex.ToString)
+            Return Status.ERR
         End Try
     End Function
 

@@ -119,8 +119,8 @@ Public Class PMBusTests
     End Sub
 
     <Fact>
-    Public Sub AnExceptionIsShownInAMessageBoxAndTheDefaultStatusReturned()
-        Dim result As Status = Status.ERR
+    Public Sub AnExceptionIsShownInAMessageBoxAndErrReturned()
+        Dim result As Status = Status.OK
         Dim lines() As String = Nothing
         'a word write of a single byte throws inside pmbusWrite
         Dim caller As New Thread(Sub() lines = onBus(Sub() result = bus.pmbusWrite(devAddr, Command.vout_command, {&H12})))
@@ -136,7 +136,7 @@ Public Class PMBusTests
         Assert.True(caller.IsAlive)
         box.Invoke(Sub() box.Close())
         Assert.True(caller.Join(10000))
-        Assert.Equal(Status.OK, result)
+        Assert.Equal(Status.ERR, result)
         Assert.Empty(lines)
     End Sub
 End Class
