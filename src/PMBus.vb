@@ -41,7 +41,7 @@ Public Class PMBus
     '**************************************************************************
     'Struct For Pmbus Commands
     '**************************************************************************
-    Public commands(254 - 1) As CommandStruct
+    Public commands(Command.max) As CommandStruct
     ''' <summary>
     ''' The commands array above holds 254 entries, indices 0 to 253. Each Command value serves
     ''' both as its index in that array and as the code byte sent on the bus. The highest
