@@ -182,8 +182,7 @@ Public Class PMBus
                 ' write-only entries such as clear_faults and for most manufacturer entries.
                 ' It returns ERR without touching the bus.
                 Case ReadTrans.invalid
-                    ret = Status.ERR
-                    Return ret
+                    Return Status.ERR
             End Select
         Catch ex As Exception
             ' Every exception ends here, including an out-of-range commandID and a Nothing
